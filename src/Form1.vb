@@ -1,12 +1,12 @@
 Imports System.IO
 Public Class Form1
     Dim j_path_main As String = Directory.GetCurrentDirectory
-    Dim j_path_bin As String = j_path_main & "\Bin"
+    Dim j_path_bin As String = j_path_main & "/Bin"
     Dim j_path_expand As String = j_path_bin
     Dim j_path_cdimage As String = j_path_bin
-    Dim j_path_peimg As String = "C:\Program Files\Windows AIK\Tools\PETools"
-    Dim j_path_pkgmgr As String = "C:\Program Files\Windows AIK\Tools\x86\Servicing"
-    Dim j_path_imagex As String = "C:\Program Files\Windows AIK\Tools\x86"
+    Dim j_path_peimg As String = Environ("ProgramFiles") & "/Windows AIK/Tools/PETools"
+    Dim j_path_pkgmgr As String = Environ("ProgramFiles") & "/Windows AIK/Tools/x86/Servicing"
+    Dim j_path_imagex As String = Environ("ProgramFiles") & "/Windows AIK/Tools/x86"
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim temp1() As String
@@ -21,13 +21,13 @@ Public Class Form1
             Me.Close()
         End If
 
-        If System.IO.File.Exists("c:\windows\system32\drivers\wimfltr.sys") = False Then
+        If System.IO.File.Exists(Environ("windir") & "/system32/drivers/wimfltr.sys") = False Then
             MsgBox("Windows AIK is not Installed !!", MsgBoxStyle.Critical, Me.AcceptButton)
             Me.Close()
         End If
 
-        If System.IO.File.Exists(j_path_bin & "\Vista-Tool.ini") = True Then
-            temp5 = File.ReadAllLines(j_path_bin & "\Vista-Tool.ini")
+        If System.IO.File.Exists(j_path_bin & "/Vista-Tool.ini") = True Then
+            temp5 = File.ReadAllLines(j_path_bin & "/Vista-Tool.ini")
             Dim i As Integer
 
             For i = 0 To temp5.GetLength(0) - 1
@@ -71,7 +71,7 @@ Public Class Form1
 
         ' A Windows folder inside the mount path is the only sign of a mounted image. With the "?"
         ' default the path does not exist, so this stays false.
-        If Directory.Exists(Label_mount.Text & "\Windows") Then ' Already Mounted
+        If Directory.Exists(Label_mount.Text & "/Windows") Then ' Already Mounted
             ComboBox1.Enabled = False
             CheckBox1.Enabled = False
             CheckBox2.Enabled = True
@@ -87,9 +87,9 @@ Public Class Form1
     End Sub
 
     Private Sub Button_vistadvd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_vistadvd.Click
-        ' All five buttons share one dialog and ignore its result. After Cancel, SelectedPath
-        ' still holds the last folder picked with any button.
-        FolderBrowserDialog1.ShowDialog()
+        ' All five buttons share one dialog. After Cancel, SelectedPath still holds the last
+        ' folder picked with any button, so the folder is taken only when the dialog returns OK.
+        If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
             MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
         Else
@@ -98,7 +98,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button_mount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_mount.Click
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
             MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
         Else
@@ -107,7 +107,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button_hotfix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_hotfix.Click
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
             MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
         Else
@@ -116,7 +116,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button_drivers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_drivers.Click
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
             MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
         Else
@@ -125,7 +125,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button_iso_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_iso.Click
-        FolderBrowserDialog1.ShowDialog()
+        If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
             MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
         Else
@@ -153,7 +153,7 @@ Public Class Form1
         temp200(5) = "imagenr_default=" & ComboBox1.SelectedItem
         ' Settings are saved before any check, so they are kept even when a later step exits
         ' early. An empty image selection is written as "imagenr_default=".
-        System.IO.File.WriteAllLines(j_path_bin & "\Vista-Tool.ini", temp200)
+        System.IO.File.WriteAllLines(j_path_bin & "/Vista-Tool.ini", temp200)
 
         If CheckBox1.Checked Then ' Mount
 
@@ -180,7 +180,7 @@ Public Class Form1
             Dim proc1 As New Process
             proc1.StartInfo.FileName = "imagex.exe"
             ' Example: "/MOUNTRW D:\DVD\SOURCES\INSTALL.WIM 3 D:\Mount".
-            proc1.StartInfo.Arguments = "/MOUNTRW " & Label_vistadvd.Text & "\SOURCES\INSTALL.WIM " & imagenr & " " & Label_mount.Text
+            proc1.StartInfo.Arguments = "/MOUNTRW " & Label_vistadvd.Text & "/SOURCES/INSTALL.WIM " & imagenr & " " & Label_mount.Text
             If CheckBox_hideprompt.Checked Then proc1.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             proc1.Start()
             proc1.WaitForExit()
@@ -202,10 +202,10 @@ Public Class Form1
 
             ' Temp1 and Temp2 are recreated empty so leftovers from an earlier or interrupted run
             ' are not imported again. Both live inside the hotfix folder, which must be writable.
-            If Directory.Exists(Label_hotfix.Text & "\Temp1") Then Directory.Delete(Label_hotfix.Text & "\Temp1", True)
-            If Directory.Exists(Label_hotfix.Text & "\Temp2") Then Directory.Delete(Label_hotfix.Text & "\Temp2", True)
-            Directory.CreateDirectory(Label_hotfix.Text & "\Temp1")
-            Directory.CreateDirectory(Label_hotfix.Text & "\Temp2")
+            If Directory.Exists(Label_hotfix.Text & "/Temp1") Then Directory.Delete(Label_hotfix.Text & "/Temp1", True)
+            If Directory.Exists(Label_hotfix.Text & "/Temp2") Then Directory.Delete(Label_hotfix.Text & "/Temp2", True)
+            Directory.CreateDirectory(Label_hotfix.Text & "/Temp1")
+            Directory.CreateDirectory(Label_hotfix.Text & "/Temp2")
 
 
             Directory.SetCurrentDirectory(j_path_expand)
@@ -214,18 +214,18 @@ Public Class Form1
             proc2.StartInfo.FileName = "expand.exe"
             ' Every .msu is expanded into Temp1. Only files matching *KB*.cab are carried on to
             ' Temp2.
-            proc2.StartInfo.Arguments = Label_hotfix.Text & "\*.msu " & Label_hotfix.Text & "\Temp1"
+            proc2.StartInfo.Arguments = Label_hotfix.Text & "/*.msu " & Label_hotfix.Text & "/Temp1"
             If CheckBox_hideprompt.Checked Then proc2.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             proc2.Start()
             proc2.WaitForExit()
             If proc2 IsNot Nothing Then proc2.Close()
 
-            temp2 = Directory.GetFiles(Label_hotfix.Text & "\Temp1", "*KB*.cab")
+            temp2 = Directory.GetFiles(Label_hotfix.Text & "/Temp1", "*KB*.cab")
             For i = 0 To temp2.GetLength(0) - 1
                 temp2(i) = FileIO.FileSystem.GetFileInfo(temp2(i)).Name
             Next
             For i = 0 To temp2.GetLength(0) - 1
-                System.IO.File.Move(Label_hotfix.Text & "\Temp1\" & temp2(i), Label_hotfix.Text & "\Temp2\" & temp2(i))
+                System.IO.File.Move(Label_hotfix.Text & "/Temp1/" & temp2(i), Label_hotfix.Text & "/Temp2/" & temp2(i))
             Next
             ' The default search covers only the top folder, so the Temp subfolders are not picked
             ' up again here.
@@ -234,13 +234,13 @@ Public Class Form1
                 temp2(i) = FileIO.FileSystem.GetFileInfo(temp2(i)).Name
             Next
             For i = 0 To temp2.GetLength(0) - 1
-                ' Copy does not overwrite. A loose .cab with the same name as one taken from an
-                ' .msu makes this throw.
-                System.IO.File.Copy(Label_hotfix.Text & "\" & temp2(i), Label_hotfix.Text & "\Temp2\" & temp2(i))
+                ' Copy overwrites, so a loose .cab with the same name as one taken from an .msu
+                ' is imported once.
+                System.IO.File.Copy(Label_hotfix.Text & "/" & temp2(i), Label_hotfix.Text & "/Temp2/" & temp2(i), True)
             Next
 
             ' Only file names are kept; the full path is rebuilt in the import arguments.
-            temp2 = Directory.GetFiles(Label_hotfix.Text & "\Temp2", "*.cab")
+            temp2 = Directory.GetFiles(Label_hotfix.Text & "/Temp2", "*.cab")
             For i = 0 To temp2.GetLength(0) - 1
                 temp2(i) = FileIO.FileSystem.GetFileInfo(temp2(i)).Name
             Next
@@ -251,7 +251,7 @@ Public Class Form1
 
                 Dim proc3 As New Process
                 proc3.StartInfo.FileName = "peimg.exe"
-                proc3.StartInfo.Arguments = Label_mount.Text & " /import=" & Label_hotfix.Text & "\Temp2\" & temp2(i)
+                proc3.StartInfo.Arguments = Label_mount.Text & " /import=" & Label_hotfix.Text & "/Temp2/" & temp2(i)
                 If CheckBox_hideprompt.Checked Then proc3.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
                 proc3.Start()
                 proc3.WaitForExit()
@@ -282,8 +282,8 @@ Public Class Form1
 
             ' If an earlier step throws, these folders remain and are cleared at the start of the
             ' next run.
-            Directory.Delete(Label_hotfix.Text & "\Temp1", True)
-            Directory.Delete(Label_hotfix.Text & "\Temp2", True)
+            Directory.Delete(Label_hotfix.Text & "/Temp1", True)
+            Directory.Delete(Label_hotfix.Text & "/Temp2", True)
 
             Directory.SetCurrentDirectory(j_path_main)
             Label_wait.Text = "Done"
@@ -301,11 +301,11 @@ Public Class Form1
             ' Bin\DRIVERS.XML is a template. A copy with the driver folder filled in is written
             ' into the driver folder, given to pkgmgr, then deleted. Exiting here also skips
             ' unmount, ISO and the checkbox reset below.
-            If File.Exists(j_path_bin & "\DRIVERS.XML") = False Then
+            If File.Exists(j_path_bin & "/DRIVERS.XML") = False Then
                 MsgBox("Error in Path Bin, cannot find Drivers.xml, no Drivers are Integrated !!!", MsgBoxStyle.Critical, Me.AcceptButton)
                 Exit Sub
             End If
-            temp3 = File.ReadAllLines(j_path_bin & "\DRIVERS.XML")
+            temp3 = File.ReadAllLines(j_path_bin & "/DRIVERS.XML")
             For j = 0 To temp3.GetLength(0) - 1
                 If temp3(j).Contains("<Path>") Then
                     ' The whole line is replaced with fixed indentation, and only the first line
@@ -314,7 +314,7 @@ Public Class Form1
                     Exit For
                 End If
             Next
-            File.WriteAllLines(Label_drivers.Text & "\DRIVERS.XML", temp3)
+            File.WriteAllLines(Label_drivers.Text & "/DRIVERS.XML", temp3)
 
             Directory.SetCurrentDirectory(j_path_pkgmgr)
 
@@ -322,14 +322,14 @@ Public Class Form1
             proc6.StartInfo.FileName = "pkgmgr.exe"
             ' The log is written under the folder the program was started from, not the current
             ' directory.
-            proc6.StartInfo.Arguments = "/o:" & Label_mount.Text & ";" & Label_mount.Text & "\Windows /n:" & Label_drivers.Text & "\DRIVERS.XML /l:" & j_path_main & "\Driverlog"
+            proc6.StartInfo.Arguments = "/o:" & Label_mount.Text & ";" & Label_mount.Text & "/Windows /n:" & Label_drivers.Text & "/DRIVERS.XML /l:" & j_path_main & "/Driverlog"
             If CheckBox_hideprompt.Checked Then proc6.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             proc6.Start()
             proc6.WaitForExit()
             If proc6 IsNot Nothing Then proc6.Close()
 
             Directory.SetCurrentDirectory(j_path_main)
-            File.Delete(Label_drivers.Text & "\DRIVERS.XML")
+            File.Delete(Label_drivers.Text & "/DRIVERS.XML")
 
             Label_wait.Text = "Done"
             Label_wait.ForeColor = Color.White
@@ -395,10 +395,10 @@ Public Class Form1
 
 
             ' The output name is fixed, so an earlier ISO in the target folder is always replaced.
-            If File.Exists(Label_iso.Text & "\Vista-DVD.ISO") Then File.Delete(Label_iso.Text & "\Vista-DVD.ISO")
+            If File.Exists(Label_iso.Text & "/Vista-DVD.ISO") Then File.Delete(Label_iso.Text & "/Vista-DVD.ISO")
             Dim proc9 As New Process
             proc9.StartInfo.FileName = "Cdimage.exe"
-            proc9.StartInfo.Arguments = "-t11/02/2006,12:00:00 -lLRMCFRE_EN_DVD -bboot.bin -u2 -h -k -m -o " & Label_vistadvd.Text & " " & Label_iso.Text & "\Vista-DVD.ISO"
+            proc9.StartInfo.Arguments = "-t11/02/2006,12:00:00 -lLRMCFRE_EN_DVD -bboot.bin -u2 -h -k -m -o " & Label_vistadvd.Text & " " & Label_iso.Text & "/Vista-DVD.ISO"
             If CheckBox_hideprompt.Checked Then proc9.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             proc9.Start()
             proc9.WaitForExit()
@@ -425,7 +425,7 @@ Public Class Form1
         CheckBox6.Enabled = True
         CheckBox6.Checked = False
 
-        If Directory.Exists(Label_mount.Text & "\Windows") Then ' Already Mounted
+        If Directory.Exists(Label_mount.Text & "/Windows") Then ' Already Mounted
             ComboBox1.Enabled = False
             CheckBox1.Enabled = False
             CheckBox1.Checked = False
