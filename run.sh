@@ -13,11 +13,11 @@ if [ -n "$missing" ]; then
   DEBIAN_FRONTEND=noninteractive $sudo apt-get install -y -qq $missing
 fi
 
-dotnet build -nologo -v q src/VistaTool.vbproj
-dotnet build -nologo -v q stubs/AikTools.vbproj
+dotnet build -nologo -v q -clp:NoSummary src/VistaTool.vbproj
+dotnet build -nologo -v q -clp:NoSummary stubs/AikTools.vbproj
 homes=src/bin/Debug/net48
 if [ "${1:-}" = test ]; then
-  dotnet build -nologo -v q tests/VistaTool.Tests.vbproj
+  dotnet build -nologo -v q -clp:NoSummary tests/VistaTool.Tests.vbproj
   homes="$homes tests/bin/Debug/net48"
 fi
 
