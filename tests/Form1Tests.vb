@@ -221,13 +221,12 @@ Public Class Form1Tests
     End Sub
 
     ' Form1 started in the home folder, with Bin/Vista-Tool.ini holding the given lines.
-    Function Open(ParamArray ini() As String) As Vista_Tool.Form1
+    Sub Open(ParamArray ini() As String)
         If ini.Length > 0 Then File.WriteAllLines(home & "/Bin/Vista-Tool.ini", ini)
         Directory.SetCurrentDirectory(home)
         form = New Vista_Tool.Form1
         form.Show()
-        Return form
-    End Function
+    End Sub
 
     ' A click as a user makes it: the box toggles, then its Click handler runs.
     Shared Sub ClickBoxes(ParamArray boxes() As CheckBox)
