@@ -310,7 +310,7 @@ Public Class Form1
                 If temp3(j).Contains("<Path>") Then
                     ' The whole line is replaced with fixed indentation, and only the first line
                     ' containing "<Path>" is changed. Anything else on that line is lost.
-                    temp3(j) = "                    <Path>" & Label_drivers.Text & "</Path>"
+                    temp3(j) = "                    <Path>" & Security.SecurityElement.Escape(Label_drivers.Text) & "</Path>"
                     Exit For
                 End If
             Next
@@ -483,6 +483,8 @@ Public Class Form1
             CheckBox4.Checked = False
             CheckBox5.Enabled = True
             CheckBox5.Checked = False
+            CheckBox6.Enabled = False
+            CheckBox6.Checked = False
         End If
 
         ' Unmount options stay enabled when an image was mounted before (mount box disabled), even
@@ -492,6 +494,8 @@ Public Class Form1
             CheckBox4.Checked = False
             CheckBox5.Enabled = False
             CheckBox5.Checked = False
+            CheckBox6.Enabled = False
+            CheckBox6.Checked = False
         End If
     End Sub
 
@@ -501,6 +505,8 @@ Public Class Form1
             CheckBox4.Checked = False
             CheckBox5.Enabled = True
             CheckBox5.Checked = False
+            CheckBox6.Enabled = False
+            CheckBox6.Checked = False
         End If
 
         If CheckBox3.Checked = False AndAlso CheckBox2.Checked = False AndAlso CheckBox1.Enabled = True Then
@@ -508,6 +514,8 @@ Public Class Form1
             CheckBox4.Checked = False
             CheckBox5.Enabled = False
             CheckBox5.Checked = False
+            CheckBox6.Enabled = False
+            CheckBox6.Checked = False
         End If
     End Sub
 

@@ -94,8 +94,10 @@ Module AikTools
         Dim repository As String = FindPath(windows & "/System32/DriverStore/FileRepository")
         Dim lines As New List(Of String)
 
-        For Each m As Match In Regex.Matches(File.ReadAllText(unattend), "<Path>(.*?)</Path>")
-            Dim source As String = m.Groups(1).Value.Trim()
+        Dim unattend_xml As New Xml.XmlDocument
+        unattend_xml.Load(unattend)
+        For Each node As Xml.XmlNode In unattend_xml.GetElementsByTagName("Path")
+            Dim source As String = node.InnerText.Trim()
             If Not Directory.Exists(source) Then
                 lines.Add("Path not found: " & source)
                 Continue For

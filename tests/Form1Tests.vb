@@ -90,7 +90,7 @@ Public Class Form1Tests
         ClickBoxes(form.CheckBox4, form.CheckBox5)
         Assert.Equal("1 2 3 5 6", EnabledBoxes())
         ClickBoxes(form.CheckBox2)
-        Assert.Equal("1 2 3 6", EnabledBoxes())
+        Assert.Equal("1 2 3", EnabledBoxes())
         Assert.False(form.CheckBox5.Checked)
         ClickBoxes(form.CheckBox1)
         Assert.Equal("1 6", EnabledBoxes())
