@@ -17,12 +17,12 @@ Public Class Form1
         ' would split it into separate arguments. The same rule is applied to every folder read
         ' from the ini file or picked in a dialog.
         If j_path_main.Contains(" ") Then
-            MsgBox("You cannot run this tool from a path with spaces in it : " & j_path_main, MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("You cannot run this tool from a path with spaces in it : " & j_path_main, MsgBoxStyle.Critical)
             Me.Close()
         End If
 
         If System.IO.File.Exists(Environ("windir") & "/system32/drivers/wimfltr.sys") = False Then
-            MsgBox("Windows AIK is not Installed !!", MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("Windows AIK is not Installed !!", MsgBoxStyle.Critical)
             Me.Close()
         End If
 
@@ -91,7 +91,7 @@ Public Class Form1
         ' folder picked with any button, so the folder is taken only when the dialog returns OK.
         If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
-            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical)
         Else
             Label_vistadvd.Text = FolderBrowserDialog1.SelectedPath
         End If
@@ -100,7 +100,7 @@ Public Class Form1
     Private Sub Button_mount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_mount.Click
         If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
-            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical)
         Else
             Label_mount.Text = FolderBrowserDialog1.SelectedPath
         End If
@@ -109,7 +109,7 @@ Public Class Form1
     Private Sub Button_hotfix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_hotfix.Click
         If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
-            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical)
         Else
             Label_hotfix.Text = FolderBrowserDialog1.SelectedPath
         End If
@@ -118,7 +118,7 @@ Public Class Form1
     Private Sub Button_drivers_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_drivers.Click
         If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
-            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical)
         Else
             Label_drivers.Text = FolderBrowserDialog1.SelectedPath
         End If
@@ -127,7 +127,7 @@ Public Class Form1
     Private Sub Button_iso_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_iso.Click
         If FolderBrowserDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         If FolderBrowserDialog1.SelectedPath.Contains(" ") Then
-            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical, Me.AcceptButton)
+            MsgBox("Please select a path without spaces", MsgBoxStyle.Critical)
         Else
             Label_iso.Text = FolderBrowserDialog1.SelectedPath
         End If
@@ -160,7 +160,7 @@ Public Class Form1
             ' SelectedItem is Nothing when no list entry is chosen, including when the box still
             ' shows the designer text "0", which is not an item.
             If ComboBox1.SelectedItem = Nothing Then
-                MsgBox("Please select the Image number", MsgBoxStyle.Critical, Me.AcceptButton)
+                MsgBox("Please select the Image number", MsgBoxStyle.Critical)
                 Exit Sub
             End If
 
@@ -302,7 +302,7 @@ Public Class Form1
             ' into the driver folder, given to pkgmgr, then deleted. Exiting here also skips
             ' unmount, ISO and the checkbox reset below.
             If File.Exists(j_path_bin & "/DRIVERS.XML") = False Then
-                MsgBox("Error in Path Bin, cannot find Drivers.xml, no Drivers are Integrated !!!", MsgBoxStyle.Critical, Me.AcceptButton)
+                MsgBox("Error in Path Bin, cannot find Drivers.xml, no Drivers are Integrated !!!", MsgBoxStyle.Critical)
                 Exit Sub
             End If
             temp3 = File.ReadAllLines(j_path_bin & "/DRIVERS.XML")
