@@ -447,7 +447,7 @@ Public Class Form1
     ''' These handlers listen to Click, not CheckedChanged, so setting Checked in code never starts
     ''' a cascade. When Click fires, Checked already holds the new state.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.Click
+    Private Sub CheckBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.Click
         If CheckBox1.Checked Then
             ComboBox1.Enabled = False
             CheckBox2.Enabled = True
@@ -477,7 +477,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.Click
+    Private Sub CheckBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.Click
         If CheckBox2.Checked Then
             CheckBox4.Enabled = True
             CheckBox4.Checked = False
@@ -499,7 +499,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBox3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox3.Click
+    Private Sub CheckBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox3.Click
         If CheckBox3.Checked Then
             CheckBox4.Enabled = True
             CheckBox4.Checked = False
@@ -523,7 +523,7 @@ Public Class Form1
     ''' Commit and dispose exclude each other. The ISO option is offered only after one of them is
     ''' chosen while an image is mounted.
     ''' </summary>
-    Private Sub CheckBox4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox4.Click
+    Private Sub CheckBox4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox4.Click
         If CheckBox4.Checked Then
             CheckBox5.Enabled = False
             CheckBox5.Checked = False
@@ -539,7 +539,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub CheckBox5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox5.Click
+    Private Sub CheckBox5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox5.Click
         If CheckBox5.Checked Then
             CheckBox4.Enabled = False
             CheckBox4.Checked = False
