@@ -10,8 +10,7 @@ Public Class Form1
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim temp1() As String
-        Dim temp4(0) As String
-        Dim temp5(0) As String
+        Dim ini_lines(0) As String
 
         ' Tool arguments are built by plain concatenation without quotes, so a space in any path
         ' would split it into separate arguments. The same rule is applied to every folder read
@@ -27,11 +26,11 @@ Public Class Form1
         End If
 
         If System.IO.File.Exists(j_path_bin & "/Vista-Tool.ini") = True Then
-            temp5 = File.ReadAllLines(j_path_bin & "/Vista-Tool.ini")
+            ini_lines = File.ReadAllLines(j_path_bin & "/Vista-Tool.ini")
             Dim i As Integer
 
-            For i = 0 To temp5.GetLength(0) - 1
-                temp1 = temp5(i).Split("="c)
+            For i = 0 To ini_lines.GetLength(0) - 1
+                temp1 = ini_lines(i).Split("="c)
 
                 ' Entries naming a missing folder or a path with a space are skipped, and the
                 ' label keeps its "?" default. Only the text between the first and second "=" is
@@ -141,19 +140,19 @@ Public Class Form1
     Private Sub Button_start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_start.Click
         Dim i, j As Integer
         Dim imagenr As String
-        Dim temp200(5) As String
+        Dim ini_lines(5) As String
         Dim temp2(0) As String
-        Dim temp3(0) As String
+        Dim drivers_xml(0) As String
 
-        temp200(0) = "path_vistadvd=" & Label_vistadvd.Text
-        temp200(1) = "path_mount=" & Label_mount.Text
-        temp200(2) = "path_hotfix=" & Label_hotfix.Text
-        temp200(3) = "path_drivers=" & Label_drivers.Text
-        temp200(4) = "path_iso=" & Label_iso.Text
-        temp200(5) = "imagenr_default=" & ComboBox1.SelectedItem
+        ini_lines(0) = "path_vistadvd=" & Label_vistadvd.Text
+        ini_lines(1) = "path_mount=" & Label_mount.Text
+        ini_lines(2) = "path_hotfix=" & Label_hotfix.Text
+        ini_lines(3) = "path_drivers=" & Label_drivers.Text
+        ini_lines(4) = "path_iso=" & Label_iso.Text
+        ini_lines(5) = "imagenr_default=" & ComboBox1.SelectedItem
         ' Settings are saved before any check, so they are kept even when a later step exits
         ' early. An empty image selection is written as "imagenr_default=".
-        System.IO.File.WriteAllLines(j_path_bin & "/Vista-Tool.ini", temp200)
+        System.IO.File.WriteAllLines(j_path_bin & "/Vista-Tool.ini", ini_lines)
 
         If CheckBox1.Checked Then ' Mount
 
@@ -305,16 +304,16 @@ Public Class Form1
                 MsgBox("Error in Path Bin, cannot find Drivers.xml, no Drivers are Integrated !!!", MsgBoxStyle.Critical)
                 Exit Sub
             End If
-            temp3 = File.ReadAllLines(j_path_bin & "/DRIVERS.XML")
-            For j = 0 To temp3.GetLength(0) - 1
-                If temp3(j).Contains("<Path>") Then
+            drivers_xml = File.ReadAllLines(j_path_bin & "/DRIVERS.XML")
+            For j = 0 To drivers_xml.GetLength(0) - 1
+                If drivers_xml(j).Contains("<Path>") Then
                     ' The whole line is replaced with fixed indentation, and only the first line
                     ' containing "<Path>" is changed. Anything else on that line is lost.
-                    temp3(j) = "                    <Path>" & Security.SecurityElement.Escape(Label_drivers.Text) & "</Path>"
+                    drivers_xml(j) = "                    <Path>" & Security.SecurityElement.Escape(Label_drivers.Text) & "</Path>"
                     Exit For
                 End If
             Next
-            File.WriteAllLines(Label_drivers.Text & "/DRIVERS.XML", temp3)
+            File.WriteAllLines(Label_drivers.Text & "/DRIVERS.XML", drivers_xml)
 
             Directory.SetCurrentDirectory(j_path_pkgmgr)
 
